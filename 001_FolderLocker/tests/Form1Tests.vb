@@ -7,6 +7,10 @@ Public Class Form1Tests
         Environment.CurrentDirectory = Folder
     End Sub
 
+    Private Shared Function OwnerPermissions(ByVal path As String) As Mono.Unix.FileAccessPermissions
+        Return New Mono.Unix.UnixDirectoryInfo(path).FileAccessPermissions And Mono.Unix.FileAccessPermissions.UserReadWriteExecute
+    End Function
+
     ' The folders of the suite that Form1 looks for, in the working folder as Linux reads them.
     Private Sub InstallSuite()
         IO.Directory.CreateDirectory("C:\ProgramData\LormeNixTS")
@@ -39,5 +43,47 @@ Public Class Form1Tests
         form.ListBox1.Items.Remove("/one")
         form.Close()
         Assert.Equal({"/two"}, IO.File.ReadAllLines(ListFile))
+    End Sub
+
+    <Fact>
+    Public Sub LockTakesTheOwnerPermissionsOfTheChosenFolderAndListsIt()
+        InstallSuite()
+        Dim chosen = IO.Directory.CreateDirectory("chosen").FullName
+        Dim form As New Form1
+        Answer(AddressOf form.Show)
+        form.FolderBrowserDialog1.SelectedPath = chosen
+        Assert.Equal({"Folder Locked Successfully"}, Answer(AddressOf form.btnLock.PerformClick))
+        Assert.Equal(0, OwnerPermissions(chosen))
+        Assert.Equal({chosen}, form.ListBox1.Items.Cast(Of String))
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnlockGivesTheSelectedFolderItsOwnerPermissionsBackAndDropsIt()
+        InstallSuite()
+        Dim folders = {"one", "two"}.Select(Function(name) New Mono.Unix.UnixDirectoryInfo(IO.Directory.CreateDirectory(name).FullName)).ToArray()
+        For Each locked In folders
+            locked.FileAccessPermissions = Mono.Unix.FileAccessPermissions.GroupRead
+        Next
+        IO.File.WriteAllLines(ListFile, folders.Select(Function(locked) locked.FullName))
+        Dim form As New Form1
+        Answer(AddressOf form.Show)
+        form.ListBox1.SelectedIndex = 0
+        Assert.Equal({"Folder Unlocked Successfully"}, Answer(AddressOf form.btnUnlock.PerformClick))
+        Assert.Equal(Mono.Unix.FileAccessPermissions.UserReadWriteExecute, OwnerPermissions(folders(0).FullName))
+        Assert.Equal(0, OwnerPermissions(folders(1).FullName))
+        Assert.Equal({folders(1).FullName}, form.ListBox1.Items.Cast(Of String))
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ACancelledDialogOrNothingSelectedOnlyTellsTheUser()
+        InstallSuite()
+        Dim form As New Form1
+        Answer(AddressOf form.Show)
+        Assert.Equal({"Please Select One Folder, then Click OK"}, Answer(AddressOf form.btnLock.PerformClick, False))
+        Assert.Empty(form.ListBox1.Items)
+        Assert.Equal({"Please Select One Folder From List"}, Answer(AddressOf form.btnUnlock.PerformClick))
+        form.Close()
     End Sub
 End Class
