@@ -59,9 +59,9 @@ Public Class Form1
         Next
 
 
-        ' The list is saved only if this folder exists, one path per line, which is the format
-        ' Form1_Load reads back.
-        If Directory.Exists("C:\ProgramData\LormeNixTSTemp") Then
+        ' The list is saved only if Form1_Load read it (Lock is then enabled) and this folder
+        ' exists, one path per line, which is the format Form1_Load reads back.
+        If btnLock.Enabled AndAlso Directory.Exists("C:\ProgramData\LormeNixTSTemp") Then
             File.WriteAllText("C:\ProgramData\LormeNixTSTemp\LF.txt", filePaths.ToString)
         End If
     End Sub
@@ -76,6 +76,7 @@ Public Class Form1
             btnUnlock.Enabled = False
         Else
             Dim File As String = "C:\ProgramData\LormeNixTSTemp\LF.txt"
+            Directory.CreateDirectory("C:\ProgramData\LormeNixTSTemp")
             If System.IO.File.Exists(File) = False Then
                 System.IO.File.Create(File).Dispose()
             End If

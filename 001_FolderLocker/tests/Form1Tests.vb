@@ -28,9 +28,11 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TheListComesFromLFtxtWhichIsCreatedWhenMissingAndGoesBackToItOnClose()
-        InstallSuite()
+        ' A fresh install: the suite's folder without the temp folder that holds LF.txt.
+        IO.Directory.CreateDirectory("C:\ProgramData\LormeNixTS")
         Dim form As New Form1
         Assert.Empty(Answer(AddressOf form.Show))
+        Assert.True(IO.Directory.Exists("C:\ProgramData\LormeNixTSTemp"))
         Assert.True(form.btnLock.Enabled AndAlso form.btnUnlock.Enabled)
         Assert.True(IO.File.Exists(ListFile))
         Assert.Empty(form.ListBox1.Items)
