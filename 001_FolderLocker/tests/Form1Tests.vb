@@ -11,10 +11,10 @@ Public Class Form1Tests
         Return New Mono.Unix.UnixDirectoryInfo(path).FileAccessPermissions And Mono.Unix.FileAccessPermissions.UserReadWriteExecute
     End Function
 
-    ' The folders of the suite that Form1 looks for, in the working folder as Linux reads them.
+    ' The suite's folder that Form1 looks for, in the working folder as Linux reads it; Form1_Load
+    ' makes the temp folder that holds LF.txt.
     Private Sub InstallSuite()
         IO.Directory.CreateDirectory("C:\ProgramData\LormeNixTS")
-        IO.Directory.CreateDirectory("C:\ProgramData\LormeNixTSTemp")
     End Sub
 
     <Fact>
@@ -28,8 +28,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TheListComesFromLFtxtWhichIsCreatedWhenMissingAndGoesBackToItOnClose()
-        ' A fresh install: the suite's folder without the temp folder that holds LF.txt.
-        IO.Directory.CreateDirectory("C:\ProgramData\LormeNixTS")
+        InstallSuite()
         Dim form As New Form1
         Assert.Empty(Answer(AddressOf form.Show))
         Assert.True(IO.Directory.Exists("C:\ProgramData\LormeNixTSTemp"))
