@@ -40,14 +40,14 @@ namespace SSRP
                 RunBatch(listBatch);
 
                 // DeRP.bat needs its blocking helper process terminated
-                RunBatchWithEnter(deBatch);
+                RunBatchThenKillSysRstPnt(deBatch);
 
                 // This runs only after the delete step has fully exited, so creation never
                 // overlaps deletion.
                 RunBatch(createBatch);
 
                 // Exit the application after completing all batch processes
-                System.Environment.Exit(0);
+                Environment.Exit(0);
             }
             catch (Exception ex)
             {
@@ -87,7 +87,7 @@ namespace SSRP
         /// Executes a batch file, waits 60 seconds, then forcefully terminates SysRstPnt.exe.
         /// </summary>
         /// <param name="batchFile">Path to the batch file.</param>
-        private static void RunBatchWithEnter(string batchFile)
+        private static void RunBatchThenKillSysRstPnt(string batchFile)
         {
             ProcessStartInfo psi = new ProcessStartInfo();
             psi.FileName = "cmd.exe";
@@ -101,7 +101,7 @@ namespace SSRP
                 if (p != null)
                 {
                     // Allow the batch file 60 seconds to run before forcing termination
-                    System.Threading.Thread.Sleep(60000);
+                    Thread.Sleep(60000);
 
                     try
                     {
