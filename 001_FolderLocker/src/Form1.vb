@@ -15,11 +15,11 @@ Public Class Form1
 
 
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim DirInfo As FileSystemSecurity = File.GetAccessControl(.SelectedPath)
+                Dim FolderSecurity As FileSystemSecurity = File.GetAccessControl(.SelectedPath)
                 ' The Deny entry for the current user overrides any Allow entries, so the folder
                 ' stays locked for this account until the same rule is removed.
-                DirInfo.AddAccessRule(New FileSystemAccessRule(Environment.UserName, FileSystemRights.FullControl, AccessControlType.Deny))
-                File.SetAccessControl(.SelectedPath, DirInfo)
+                FolderSecurity.AddAccessRule(New FileSystemAccessRule(Environment.UserName, FileSystemRights.FullControl, AccessControlType.Deny))
+                File.SetAccessControl(.SelectedPath, FolderSecurity)
 
                 ' The path is listed only after the new rules are written, so a failed write never
                 ' shows up as a locked folder.
@@ -36,11 +36,11 @@ Public Class Form1
     Private Sub btnUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnlock.Click
         If ListBox1.SelectedIndex >= 0 Then
 
-            Dim DirInfo As FileSystemSecurity = File.GetAccessControl(ListBox1.SelectedItem)
+            Dim FolderSecurity As FileSystemSecurity = File.GetAccessControl(ListBox1.SelectedItem)
             ' This must match the rule added on lock, with the same user name, rights and Deny
             ' type, or nothing is removed.
-            DirInfo.RemoveAccessRule(New FileSystemAccessRule(Environment.UserName, FileSystemRights.FullControl, AccessControlType.Deny))
-            File.SetAccessControl(ListBox1.SelectedItem, DirInfo)
+            FolderSecurity.RemoveAccessRule(New FileSystemAccessRule(Environment.UserName, FileSystemRights.FullControl, AccessControlType.Deny))
+            File.SetAccessControl(ListBox1.SelectedItem, FolderSecurity)
 
             ListBox1.Items.Remove(ListBox1.SelectedItem)
             MessageBox.Show("Folder Unlocked Successfully")
@@ -75,16 +75,16 @@ Public Class Form1
             btnLock.Enabled = False
             btnUnlock.Enabled = False
         Else
-            Dim File As String = "C:\ProgramData\LormeNixTSTemp\LF.txt"
+            Dim ListFile As String = "C:\ProgramData\LormeNixTSTemp\LF.txt"
             Directory.CreateDirectory("C:\ProgramData\LormeNixTSTemp")
-            If System.IO.File.Exists(File) = False Then
-                System.IO.File.Create(File).Dispose()
+            If System.IO.File.Exists(ListFile) = False Then
+                System.IO.File.Create(ListFile).Dispose()
             End If
 
 
             ' An empty file gives an empty list.
-            Dim routerArray As String() = System.IO.File.ReadAllLines("C:\ProgramData\LormeNixTSTemp\LF.txt")
-            ListBox1.Items.AddRange(routerArray)
+            Dim lockedFolders As String() = System.IO.File.ReadAllLines(ListFile)
+            ListBox1.Items.AddRange(lockedFolders)
         End If
 
     End Sub
